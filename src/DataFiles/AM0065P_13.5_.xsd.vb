@@ -1,7 +1,7 @@
 Imports ASNA.DataGate.Common, ASNA.DataGate.Client
 Imports System.ComponentModel
 
-Namespace DataFiles
+Namespace FerliWinServer
 ''' <summary>
 ''' Typed DataGate dataset for the file AM0065P. It has one record format, AM0065P1, and a key made
 ''' of a single field.
@@ -18,7 +18,7 @@ Public Class Styring_AM0065P : Inherits AdgDataSet
     ''' <summary>
     ''' Stays Nothing until InitializeFormats runs.
     ''' </summary>
-    Public fmtAM0065P1 As AM0065P1
+    Public AM0065P1Row As AM0065P1
 
     Public Sub New()
         MyBase.New("Styring_AM0065P")
@@ -38,7 +38,7 @@ ByVal context As System.Runtime.Serialization.StreamingContext)
     Public Overrides Sub InitializeFormats()
         ' This name has to equal the element name in xmlStr. If it does not, Tables returns
         ' Nothing and the format wrapper gets no table.
-        Me.fmtAM0065P1 = New AM0065P1(Me.Tables("AM0065P1"), Me)
+        Me.AM0065P1Row = New AM0065P1(Me.Tables("AM0065P1"), Me)
     End Sub
 
     Public Overrides Sub Initialize()

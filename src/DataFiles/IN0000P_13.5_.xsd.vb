@@ -1,7 +1,7 @@
 Imports ASNA.DataGate.Common, ASNA.DataGate.Client
 Imports System.ComponentModel
 
-Namespace DataFiles
+Namespace FerliWinServer
 ''' <summary>
 ''' Typed DataGate dataset for the file IN0000P. It has one record format, IN0000P1, keyed on
 ''' INUSER.
@@ -17,7 +17,7 @@ Public Class Styring_IN0000P : Inherits AdgDataSet
     ''' <summary>
     ''' Stays Nothing until InitializeFormats runs.
     ''' </summary>
-    Public fmtIN0000P1 As IN0000P1
+    Public IN0000P1Row As IN0000P1
 
     Public Sub New()
         MyBase.New("Styring_IN0000P")
@@ -36,7 +36,7 @@ ByVal context As System.Runtime.Serialization.StreamingContext)
 
     Public Overrides Sub InitializeFormats()
         ' "IN0000P1" must match the element name in xmlStr, or Tables returns Nothing.
-        Me.fmtIN0000P1 = New IN0000P1(Me.Tables("IN0000P1"), Me)
+        Me.IN0000P1Row = New IN0000P1(Me.Tables("IN0000P1"), Me)
     End Sub
 
     Public Overrides Sub Initialize()

@@ -17,7 +17,7 @@ Public Class Styring_MemLEYFI : Inherits AdgDataSet
     ''' <summary>
     ''' Stays Nothing until InitializeFormats runs.
     ''' </summary>
-    Public fmtMemFileFmt As MemFileFmt
+    Public MemFileFmtRow As MemFileFmt
 
     Public Sub New()
         MyBase.New("Styring_MemLEYFI")
@@ -35,7 +35,7 @@ ByVal context As System.Runtime.Serialization.StreamingContext)
 
     Public Overrides Sub InitializeFormats()
         ' The table name has to match the MemFileFmt element in xmlStr, or Tables returns Nothing.
-        Me.fmtMemFileFmt = New MemFileFmt(Me.Tables("MemFileFmt"), Me)
+        Me.MemFileFmtRow = New MemFileFmt(Me.Tables("MemFileFmt"), Me)
     End Sub
 
     Public Overrides Sub Initialize()
