@@ -132,15 +132,18 @@ Public Class StyringTests
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         Dim form As Styring = Nothing
-        Do While form Is Nothing
+        Do While form Is Nothing AndAlso ui.IsAlive
             Thread.Sleep(50)
             form = Application.OpenForms.OfType(Of Styring)().FirstOrDefault()
         Loop
         Dim shown As String() = Nothing, choices As Object() = Nothing
         form.Invoke(Sub()
-                        shown = Listed(form)
-                        choices = Find(Of ComboBox)(form, "cboLEYFI").Items.Cast(Of Object)().ToArray()
-                        form.Close()
+                        Try
+                            shown = Listed(form)
+                            choices = Find(Of ComboBox)(form, "cboLEYFI").Items.Cast(Of Object)().ToArray()
+                        Finally
+                            form.Close()
+                        End Try
                     End Sub)
         ui.Join()
 
@@ -288,16 +291,17 @@ Public Class StyringTests
 #Region "6. Toggle permission"
     <Fact>
     Public Sub ADoubleClickFlipsThePermission()
-        PutPermissions("ANNA|Anna|SEC|J", "BOB|Bob|ADM|J", "ZED|Zed|SEC|N")
+        ' ZED's type is in lower case, as "Ný færsla" lets it be written.
+        PutPermissions("ANNA|Anna|SEC|J", "BOB|Bob|ADM|J", "ZED|Zed|sec|N")
         Run(Sub(form)
                 SelectRow(form, 1)
                 Raise(form, "OnDoubleClick", EventArgs.Empty)
-                Assert.Equal({"BOB|Bob|ADM|N", "ZED|Zed|SEC|N"}, Listed(form))
+                Assert.Equal({"BOB|Bob|ADM|N", "ZED|Zed|sec|N"}, Listed(form))
                 SelectRow(form, 1)
                 Raise(form, "OnDoubleClick", EventArgs.Empty)
-                Assert.Equal({"ZED|Zed|SEC|J"}, Listed(form))
+                Assert.Equal({"ZED|Zed|sec|J"}, Listed(form))
             End Sub)
-        Assert.Equal({"ANNA|Anna|SEC|J", "BOB|Bob|ADM|N", "ZED|Zed|SEC|J"}, StoredPermissions())
+        Assert.Equal({"ANNA|Anna|SEC|J", "BOB|Bob|ADM|N", "ZED|Zed|sec|J"}, StoredPermissions())
     End Sub
 
     <Fact>

@@ -589,7 +589,7 @@ Partial Public Class Styring
 
             ' Only the first record for the user is checked. If its type differs from the clicked
             ' row, nothing is toggled and the grid is just reloaded.
-            If HelperFunctions.CompareStrings(ANTEGUND.ToUpper().Trim(), mANTEGUND.Trim()) = 0 Then
+            If HelperFunctions.CompareStrings(ANTEGUND.ToUpper().Trim(), mANTEGUND.ToUpper().Trim()) = 0 Then
 
                 ' The new value is taken from the grid field mANLEYFI. Any value other than J or N
                 ' leaves ANLEYFI as read, and the record is still rewritten.
