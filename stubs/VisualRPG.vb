@@ -112,6 +112,12 @@ Namespace ASNA.VisualRPG.Runtime
             Return 0
         End Function
 
+        ''' <summary>Whether there is a record at index and its key equals the key.</summary>
+        Protected Function KeyEquals(index As Integer, key As AdgKeyTable) As Boolean
+            Return index < Records.Rows.Count AndAlso
+                CompareKey(Records.Rows(index), key.Row.ItemArray, key.KeyPartCount) = 0
+        End Function
+
         ''' <summary>The first record whose key is not less than the key (greater, with after).</summary>
         Protected Function FindKey(key As Object(), parts As Integer, after As Boolean) As Integer
             Dim i As Integer = 0
@@ -168,8 +174,7 @@ Namespace ASNA.VisualRPG.Runtime
         ''' <summary>Reads the first record whose key equals the key, and sets %notfound.</summary>
         Public Sub ChainKey(recordFormat As String, key As AdgKeyTable, lockRecord As Boolean)
             Dim index As Integer = FindKey(key.Row.ItemArray, key.KeyPartCount, False)
-            Dim found As Boolean = index < Records.Rows.Count AndAlso
-                CompareKey(Records.Rows(index), key.Row.ItemArray, key.KeyPartCount) = 0
+            Dim found As Boolean = KeyEquals(index, key)
             Thread.SetData(Thread.GetNamedDataSlot("%notfound"), Not found)
             If found Then ReadRecord(index)
         End Sub
@@ -232,8 +237,7 @@ Namespace ASNA.VisualRPG.Runtime
 
         ''' <summary>Reads the next record if its key equals the key, else sets %eof.</summary>
         Public Sub ReadEqualKey(recordFormat As String, key As AdgKeyTable, lockRecord As Boolean, waitForRecord As Boolean)
-            Dim found As Boolean = NextRecord < Records.Rows.Count AndAlso
-                CompareKey(Records.Rows(NextRecord), key.Row.ItemArray, key.KeyPartCount) = 0
+            Dim found As Boolean = KeyEquals(NextRecord, key)
             Thread.SetData(Thread.GetNamedDataSlot("%eof"), Not found)
             If found Then ReadRecord(NextRecord)
         End Sub
