@@ -128,24 +128,27 @@ Public Class StyringTests
     Public Sub MainListsRecordsInUserOrderAndFillsBlankNamesFromTheDirectory()
         PutPermissions("ZED|Zed Zedson|SEC|J", "ANNA||SEC|N", "BOB||ADM|J", "CARL||SEC|J")
         PutDirectory("ANNA|Anna Jonsdottir|anna@x", "CARL||carl@x")
-        Dim ui As New Thread(AddressOf Styring.Main)
+        Dim ui As New Thread(AddressOf Styring.Main) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        Dim form As Styring = Nothing
-        Do While form Is Nothing AndAlso ui.IsAlive
-            Thread.Sleep(50)
-            form = Application.OpenForms.OfType(Of Styring)().FirstOrDefault()
-        Loop
         Dim shown As String() = Nothing, choices As Object() = Nothing
-        form.Invoke(Sub()
-                        Try
-                            shown = Listed(form)
-                            choices = Find(Of ComboBox)(form, "cboLEYFI").Items.Cast(Of Object)().ToArray()
-                        Finally
-                            form.Close()
-                        End Try
-                    End Sub)
-        ui.Join()
+        Dim deadline As Date = Date.Now.AddSeconds(30)
+        Do While shown Is Nothing AndAlso ui.IsAlive AndAlso Date.Now < deadline
+            Thread.Sleep(50)
+            Dim form As Styring = Application.OpenForms.OfType(Of Styring)().FirstOrDefault()
+            ' The grid is bound at the end of Load.
+            If form IsNot Nothing Then form.Invoke(
+                Sub()
+                    If Grid(form).DataSource Is Nothing Then Return
+                    Try
+                        shown = Listed(form)
+                        choices = Find(Of ComboBox)(form, "cboLEYFI").Items.Cast(Of Object)().ToArray()
+                    Finally
+                        form.Close()
+                    End Try
+                End Sub)
+        Loop
+        ui.Join(TimeSpan.FromSeconds(30))
 
         ' ANNA is named from the directory; BOB isn't in it and CARL's name there is blank.
         Dim expected As String() = {"ANNA|Anna Jonsdottir|SEC|N", "BOB||ADM|J", "CARL||SEC|J", "ZED|Zed Zedson|SEC|J"}
