@@ -234,7 +234,8 @@ Public Class StyringTests
 #Region "4. Change"
     <Fact>
     Public Sub AChangeRewritesTheUsersRecordOfThatType()
-        PutPermissions("ANNA|Anna|SEC|J", "BOB|Bob|ADM|J", "BOB|Bob|SEC|J", "ZED|Zed|SEC|J")
+        ' eve is in lower case, as "Ný færsla" lets a user be written.
+        PutPermissions("ANNA|Anna|SEC|J", "BOB|Bob|ADM|J", "BOB|Bob|SEC|J", "ZED|Zed|SEC|J", "eve|Eve|SEC|J")
         Run(Sub(form)
                 SelectRow(form, 2)
                 Menu(form, "toolStripMnuBreyta")
@@ -244,9 +245,14 @@ Public Class StyringTests
                 Click(form, "btnChange")
                 Assert.Equal("Búið að uppfæra færsluna", Status(form))
                 Assert.False(PanelShown(form))
-                Assert.Equal({"BOB|Bob|ADM|J", "BOB|Robert|SEC|N", "ZED|Zed|SEC|J"}, Listed(form))
+                Assert.Equal({"BOB|Bob|ADM|J", "BOB|Robert|SEC|N", "ZED|Zed|SEC|J", "eve|Eve|SEC|J"}, Listed(form))
+                SelectRow(form, 3)
+                Menu(form, "toolStripMnuBreyta")
+                Find(Of TextBox)(form, "txtwNAFN").Text = "Eva"
+                Click(form, "btnChange")
+                Assert.Equal({"eve|Eva|SEC|J"}, Listed(form))
             End Sub)
-        Assert.Equal({"ANNA|Anna|SEC|J", "BOB|Bob|ADM|J", "BOB|Robert|SEC|N", "ZED|Zed|SEC|J"}, StoredPermissions())
+        Assert.Equal({"ANNA|Anna|SEC|J", "BOB|Bob|ADM|J", "BOB|Robert|SEC|N", "ZED|Zed|SEC|J", "eve|Eva|SEC|J"}, StoredPermissions())
     End Sub
 
     <Fact>

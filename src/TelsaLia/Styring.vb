@@ -309,7 +309,7 @@ Partial Public Class Styring
     Private Sub btnChange_Click(ByVal sender As System.Object, _
         ByVal e As System.EventArgs) Handles btnChange.Click
 
-        ANUSER = FixedString.AdjustRightLength(txtwUSER.Text.ToUpper(), 30)
+        ANUSER = FixedString.AdjustRightLength(txtwUSER.Text, 30)
         With TryCast(AM0065P, AM0065P_f).KeyAM0065P1
             .ANUSER = ANUSER
             .KeyPartCount = 1
