@@ -110,16 +110,16 @@ Partial Public Class Styring
         FerliDB.Open()
 
         ' Open files
-        AM0065P.Open(FerliDB, CType(204, ASNA.DataGate.Common.AccessMode), False, False, _
-            CType(0, ASNA.DataGate.Common.ServerCursors))
+        AM0065P.Open(FerliDB, ASNA.DataGate.Common.AccessMode.Update, False, False, _
+            ASNA.DataGate.Common.ServerCursors.None)
 
 
         ' Open files I
         Thread.SetData(Thread.GetNamedDataSlot("%error"), False)
 
         Dim openError As Char = "0"c
-        IN0000P.Open(FerliDB, CType(128, ASNA.DataGate.Common.AccessMode), False, False, _
-            CType(0, ASNA.DataGate.Common.ServerCursors), openError)
+        IN0000P.Open(FerliDB, ASNA.DataGate.Common.AccessMode.Read, False, False, _
+            ASNA.DataGate.Common.ServerCursors.None, openError)
 
         ' The open error is folded into %error, which was set to False just before, so only this
         ' open decides the result.
@@ -619,8 +619,8 @@ Partial Public Class Styring
     Private Sub InitialState()
 
 #Region "FerliDB"
-        FerliDB = New Database("*Public/FERLI-WinServer", CType(0, VirtualTerminal), _
-           CType(0, OpenAccessDspF))
+        FerliDB = New Database("*Public/FERLI-WinServer", VirtualTerminal.None, _
+           OpenAccessDspF.None)
 
 #End Region
 #Region "AM0065P"
