@@ -144,7 +144,7 @@ Partial Public Class Styring
         LoadGrid()
 
         ' Bind the data to the DataGridView control
-        Me.dataGridLEYFI.DataSource = CType(MemLEYFI.DataSet, System.Data.DataSet).Tables(0)
+        Me.dataGridLEYFI.DataSource = MemLEYFI.DataSet.Tables(0)
         Me.Cursor = Cursors.Default
 
         Me.txtwUSER.Focus()
@@ -166,8 +166,8 @@ Partial Public Class Styring
     Private Sub MainForm_FormClosing(ByVal sender As Object, _
             ByVal e As System.Windows.Forms.FormClosingEventArgs)
         ' Close files
-        CType(AM0065P, RpgFile).Close()
-        CType(IN0000P, RpgFile).Close()
+        AM0065P.Close()
+        IN0000P.Close()
 
         ' SystemEvents is static and keeps a reference to this handler until it is removed.
         RemoveHandler SystemEvents.UserPreferenceChanged, _
@@ -215,13 +215,13 @@ Partial Public Class Styring
         ' column. Numbering must therefore restart at 1 and follow write order after each Clear.
         mRRN1 = 0
 
-        CType(MemLEYFI.DataSet, System.Data.DataSet).Clear()
+        MemLEYFI.DataSet.Clear()
         Dim counter As Integer = 0
         ' The test allows counter 0 through 5000, so at most 5001 rows are loaded. Records beyond
         ' that are not shown.
         Do While counter <= 5000
             AM0065P.ReadSeq("*FILE", False, False)
-            If CType(AM0065P, RpgFile).IsEof Then Exit Do
+            If AM0065P.IsEof Then Exit Do
 
             mANUSER = ANUSER
 
@@ -235,7 +235,7 @@ Partial Public Class Styring
                     .INUSER = ANUSER
                     .KeyPartCount = 1
                 End With
-                CType(IN0000P, RpgFile).ChainKey("*FILE", TryCast(IN0000P, IN0000P_f).KeyIN0000P1, False)
+                IN0000P.ChainKey("*FILE", TryCast(IN0000P, IN0000P_f).KeyIN0000P1, False)
 
                 IndNotFound = If(IndNotFound <> "0"c _
                    OrElse CBool(Thread.GetData(Thread.GetNamedDataSlot("%notfound"))), _
@@ -247,7 +247,7 @@ Partial Public Class Styring
                 If HelperFunctions.CompareStrings(INNAFN, "                               ") <> 0 AndAlso IndNotFound = "0"c Then
                     ' write data to Styring AM0065P( Leyfilistafærsluna í aðgangsstálinu  )
                     ANNAFN = INNAFN
-                    CType(AM0065P, RpgFile).Update("AM0065P1", Indicator)
+                    AM0065P.Update("AM0065P1", Indicator)
                 End If
 
             End If
@@ -259,7 +259,7 @@ Partial Public Class Styring
 
             ' mRRN1 is defined to be a DecimalType2 variable (TruncateResult = true)
             mRRN1 = FixedDecimal.Truncate(mRRN1 + 1D, 5, 0, False)
-            CType(MemLEYFI, RpgFile).Write("MemFileFmt", Indicator)
+            MemLEYFI.Write("MemFileFmt", Indicator)
             counter += 1
         Loop
 
@@ -274,16 +274,16 @@ Partial Public Class Styring
 
 #Region "Load VALINN notanda"
     Private Sub LoadData()
-        ' Convert.ToInt32(True) is 1, so this runs only while the edit panel is shown. Clicking
-        ' the grid while the panel is hidden leaves the text boxes unchanged.
-        If HelperFunctions.CompareStrings(Convert.ToString(Convert.ToInt32(groupbox1.Visible)), Convert.ToString("1"c)) = 0 Then
+        ' This runs only while the edit panel is shown. Clicking the grid while the panel is
+        ' hidden leaves the text boxes unchanged.
+        If groupbox1.Visible Then
             ' A grid row must be selected. The hidden wRRN1 column holds the MemLEYFI record
             ' number.
             cRRN1 = FixedDecimal.Truncate(AVRConvert.ToDecimal(dataGridLEYFI.SelectedRows(0).Cells("wRRN1").Value _
              .ToString()), 5, 0, False)
             ' The chain fills the mAN fields padded to their fixed widths. Only the user is copied
             ' to the text box untrimmed.
-            CType(MemLEYFI, RpgFile).ChainRRN("*FILE", AVRConvert.ToInt32(cRRN1), False)
+            MemLEYFI.ChainRRN("*FILE", AVRConvert.ToInt32(cRRN1), False)
             ' Relative record number
             txtwUSER.Text = mANUSER
             txtwNAFN.Text = mANNAFN.Trim()
@@ -337,7 +337,7 @@ Partial Public Class Styring
                 Dim updateError As Char = "0"c
                 ' Update rewrites the record last read by ReadEqualKey, using the fields
                 ' LoadFields just set from the text boxes.
-                CType(AM0065P, RpgFile).Update("*FILE", Indicator, updateError)
+                AM0065P.Update("*FILE", Indicator, updateError)
                 Thread.SetData(Thread.GetNamedDataSlot("%error"), CBool(Thread.GetData(Thread.GetNamedDataSlot("%error"))) _
                            OrElse updateError <> "0"c)
 
@@ -372,7 +372,7 @@ Partial Public Class Styring
 
         Thread.SetData(Thread.GetNamedDataSlot("%error"), False)
         Dim writeError As Char = "0"c
-        CType(AM0065P, RpgFile).Write("AM0065P1", Indicator, writeError)
+        AM0065P.Write("AM0065P1", Indicator, writeError)
 
         Thread.SetData(Thread.GetNamedDataSlot("%error"), CBool(Thread.GetData(Thread.GetNamedDataSlot("%error"))) _
                    OrElse writeError <> "0"c)
@@ -564,7 +564,7 @@ Partial Public Class Styring
 
         cRRN1 = FixedDecimal.Truncate(AVRConvert.ToDecimal(dataGridLEYFI.SelectedRows(0).Cells("wRRN1").Value _
              .ToString()), 5, 0, False)
-        CType(MemLEYFI, RpgFile).ChainRRN("*FILE", AVRConvert.ToInt32(cRRN1), False)
+        MemLEYFI.ChainRRN("*FILE", AVRConvert.ToInt32(cRRN1), False)
         ' Relative record number
         ' Ath. Hvort Lykill og || þurfi að vera tómir, eram við núna bara
         ' að leita að fyrstu færslu sem fannst.
@@ -601,7 +601,7 @@ Partial Public Class Styring
 
                 Thread.SetData(Thread.GetNamedDataSlot("%error"), False)
                 Dim updateError As Char = "0"c
-                CType(AM0065P, RpgFile).Update("*FILE", Indicator, updateError)
+                AM0065P.Update("*FILE", Indicator, updateError)
                 Thread.SetData(Thread.GetNamedDataSlot("%error"), CBool(Thread.GetData(Thread.GetNamedDataSlot("%error"))) _
                            OrElse updateError <> "0"c)
 
