@@ -21,15 +21,15 @@ Partial Class Styring
     Private WithEvents timer1 As Timer
     Private WithEvents label3 As Label
     Private WithEvents btnAdd As Button
-    Private WithEvents MnuSVFE As ContextMenuStrip
+    Private WithEvents MnuLEYFI As ContextMenuStrip
     Private WithEvents toolStripMnuBreyta As ToolStripMenuItem
     Private WithEvents toolStripMnuNy As ToolStripMenuItem
-    Private WithEvents toolStripMnyEyda As ToolStripMenuItem
+    Private WithEvents toolStripMnuEyda As ToolStripMenuItem
     Private WithEvents toolTip1 As ToolTip
     Private WithEvents label6 As Label
     Private WithEvents btnChange As Button
     Private WithEvents label1 As Label
-    Private WithEvents LblPonr As Label
+    Private WithEvents LblUSER As Label
     Private WithEvents btnDelete As Button
     Private WithEvents label2 As Label
     Private WithEvents groupbox1 As GroupBox
@@ -63,16 +63,16 @@ Partial Class Styring
         Me.wANTEGUND = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.wANLEYFI = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.wRRN1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.MnuSVFE = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.MnuLEYFI = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.toolStripMnuBreyta = New System.Windows.Forms.ToolStripMenuItem()
         Me.toolStripMnuNy = New System.Windows.Forms.ToolStripMenuItem()
-        Me.toolStripMnyEyda = New System.Windows.Forms.ToolStripMenuItem()
+        Me.toolStripMnuEyda = New System.Windows.Forms.ToolStripMenuItem()
         Me.label6 = New System.Windows.Forms.Label()
         Me.btnChange = New System.Windows.Forms.Button()
         Me.txtwUSER = New System.Windows.Forms.TextBox()
         Me.txtwNAFN = New System.Windows.Forms.TextBox()
         Me.label1 = New System.Windows.Forms.Label()
-        Me.LblPonr = New System.Windows.Forms.Label()
+        Me.LblUSER = New System.Windows.Forms.Label()
         Me.btnDelete = New System.Windows.Forms.Button()
         Me.TxtwTEGUND = New System.Windows.Forms.TextBox()
         Me.toolTip1 = New System.Windows.Forms.ToolTip(Me.components)
@@ -85,7 +85,7 @@ Partial Class Styring
         Me.Msg = New System.Windows.Forms.Label()
         Me.label5 = New System.Windows.Forms.Label()
         CType(Me.dataGridLEYFI, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.MnuSVFE.SuspendLayout()
+        Me.MnuLEYFI.SuspendLayout()
         Me.groupbox1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -128,7 +128,7 @@ Partial Class Styring
         Me.dataGridLEYFI.BackgroundColor = System.Drawing.SystemColors.ButtonFace
         Me.dataGridLEYFI.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dataGridLEYFI.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.wANUSER, Me.wANNAFN, Me.wANTEGUND, Me.wANLEYFI, Me.wRRN1})
-        Me.dataGridLEYFI.ContextMenuStrip = Me.MnuSVFE
+        Me.dataGridLEYFI.ContextMenuStrip = Me.MnuLEYFI
         Me.dataGridLEYFI.Location = New System.Drawing.Point(19, 63)
         Me.dataGridLEYFI.Margin = New System.Windows.Forms.Padding(2)
         Me.dataGridLEYFI.Name = "dataGridLEYFI"
@@ -194,12 +194,12 @@ Partial Class Styring
         Me.wRRN1.ReadOnly = True
         Me.wRRN1.Visible = False
         '
-        'MnuSVFE
+        'MnuLEYFI
         '
-        Me.MnuSVFE.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.toolStripMnuBreyta, Me.toolStripMnuNy, Me.toolStripMnyEyda})
-        Me.MnuSVFE.Name = "MnuPonr"
-        Me.MnuSVFE.Size = New System.Drawing.Size(144, 70)
-        Me.MnuSVFE.Text = "Viðhald"
+        Me.MnuLEYFI.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.toolStripMnuBreyta, Me.toolStripMnuNy, Me.toolStripMnuEyda})
+        Me.MnuLEYFI.Name = "MnuLEYFI"
+        Me.MnuLEYFI.Size = New System.Drawing.Size(144, 70)
+        Me.MnuLEYFI.Text = "Viðhald"
         '
         'toolStripMnuBreyta
         '
@@ -213,11 +213,11 @@ Partial Class Styring
         Me.toolStripMnuNy.Size = New System.Drawing.Size(143, 22)
         Me.toolStripMnuNy.Text = "Ný færsla"
         '
-        'toolStripMnyEyda
+        'toolStripMnuEyda
         '
-        Me.toolStripMnyEyda.Name = "toolStripMnyEyda"
-        Me.toolStripMnyEyda.Size = New System.Drawing.Size(143, 22)
-        Me.toolStripMnyEyda.Text = "Eyða færslu"
+        Me.toolStripMnuEyda.Name = "toolStripMnuEyda"
+        Me.toolStripMnuEyda.Size = New System.Drawing.Size(143, 22)
+        Me.toolStripMnuEyda.Text = "Eyða færslu"
         '
         'label6
         '
@@ -275,17 +275,17 @@ Partial Class Styring
         Me.label1.Text = "Notandanafn"
         Me.label1.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
-        'LblPonr
+        'LblUSER
         '
-        Me.LblPonr.AutoSize = True
-        Me.LblPonr.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LblPonr.ForeColor = System.Drawing.SystemColors.GrayText
-        Me.LblPonr.Location = New System.Drawing.Point(6, 16)
-        Me.LblPonr.Name = "LblPonr"
-        Me.LblPonr.Size = New System.Drawing.Size(44, 13)
-        Me.LblPonr.TabIndex = 8
-        Me.LblPonr.Text = "Notandi"
-        Me.LblPonr.TextAlign = System.Drawing.ContentAlignment.TopRight
+        Me.LblUSER.AutoSize = True
+        Me.LblUSER.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblUSER.ForeColor = System.Drawing.SystemColors.GrayText
+        Me.LblUSER.Location = New System.Drawing.Point(6, 16)
+        Me.LblUSER.Name = "LblUSER"
+        Me.LblUSER.Size = New System.Drawing.Size(44, 13)
+        Me.LblUSER.TabIndex = 8
+        Me.LblUSER.Text = "Notandi"
+        Me.LblUSER.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'btnDelete
         '
@@ -360,7 +360,7 @@ Partial Class Styring
         Me.groupbox1.Controls.Add(Me.btnAdd)
         Me.groupbox1.Controls.Add(Me.btnChange)
         Me.groupbox1.Controls.Add(Me.label1)
-        Me.groupbox1.Controls.Add(Me.LblPonr)
+        Me.groupbox1.Controls.Add(Me.LblUSER)
         Me.groupbox1.Controls.Add(Me.btnDelete)
         Me.groupbox1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.groupbox1.Location = New System.Drawing.Point(19, 346)
@@ -437,7 +437,7 @@ Partial Class Styring
         Me.Name = "Styring"
         Me.Text = "Aðgangsstýringar í Þjóðarsýn - EINGÖNGU FYRIR TÖLVUDEILD !"
         CType(Me.dataGridLEYFI, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.MnuSVFE.ResumeLayout(False)
+        Me.MnuLEYFI.ResumeLayout(False)
         Me.groupbox1.ResumeLayout(False)
         Me.groupbox1.PerformLayout()
         Me.ResumeLayout(False)

@@ -176,8 +176,8 @@ Partial Public Class Styring
     End Sub
 #End Region
 
-#Region "   tbxSvfe_TextChanged_1 Skipti yfir í lesstaðliðinn NOTANDA"
-    Private Sub tbxSvfe_TextChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+#Region "   txtWLeit_TextChanged Skipti yfir í lesstaðliðinn NOTANDA"
+    Private Sub txtWLeit_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles txtWLeit.TextChanged
         ' The search box does not filter. The seek only positions the file, and LoadGrid then
         ' reads every following record, whatever its user. Every keystroke seeks and reloads
@@ -470,7 +470,7 @@ Partial Public Class Styring
     End Sub
 #End Region
 
-#Region "   toolStripMnuBreyta_Click Úr MnuIUs menuItem Breyta"
+#Region "   toolStripMnuBreyta_Click Úr MnuLEYFI menuItem Breyta"
     Private Sub toolStripMnuBreyta_Click( _
        ByVal sender As System.Object, ByVal e As System.EventArgs) _
        Handles toolStripMnuBreyta.Click
@@ -530,10 +530,10 @@ Partial Public Class Styring
     End Sub
 #End Region
 
-#Region " toolStripMnyEyda Eyða tilteknum lykli "
-    Private Sub toolStripMnyEyda_Click( _
+#Region " toolStripMnuEyda Eyða tilteknum lykli "
+    Private Sub toolStripMnuEyda_Click( _
         ByVal sender As System.Object, ByVal e As System.EventArgs) _
-        Handles toolStripMnyEyda.Click
+        Handles toolStripMnuEyda.Click
 
         groupbox1.Text = "Eyða færslu"
         txtwUSER.Enabled = False
