@@ -4,7 +4,7 @@ Imports TelsaLia
 Imports Xunit
 
 ''' <summary>
-''' The jobs of Styring, each through the real window as Main joins it, against data files in a
+''' What Styring does, each through the real window as Main joins it, against data files in a
 ''' folder of the test's own that DATAGATE_DATA names.
 ''' </summary>
 Public Class StyringTests
@@ -123,7 +123,7 @@ Public Class StyringTests
     End Sub
 #End Region
 
-#Region "1. Start and list"
+#Region "Start and list"
     <Fact>
     Public Sub MainListsRecordsInUserOrderAndFillsBlankNamesFromTheDirectory()
         PutPermissions("ZED|Zed Zedson|SEC|J", "ANNA||SEC|N", "BOB||ADM|J", "CARL||SEC|J")
@@ -175,7 +175,7 @@ Public Class StyringTests
     End Sub
 #End Region
 
-#Region "2. Position by user"
+#Region "Position by user"
     <Fact>
     Public Sub TypingAUserListsFromTheFirstUserNotLessThanIt()
         PutPermissions("ANNA|Anna|SEC|J", "BOB|Bob|ADM|J", "BOBBY|Bobby|SEC|N", "ZED|Zed|SEC|J")
@@ -188,7 +188,7 @@ Public Class StyringTests
     End Sub
 #End Region
 
-#Region "3. New record"
+#Region "New record"
     <Fact>
     Public Sub ANewRecordIsWrittenAndListedFromItsUserOn()
         PutPermissions("ANNA|Anna|SEC|J", "ZED|Zed|SEC|J")
@@ -231,7 +231,7 @@ Public Class StyringTests
     End Sub
 #End Region
 
-#Region "4. Change"
+#Region "Change"
     <Fact>
     Public Sub AChangeRewritesTheUsersRecordOfThatType()
         ' eve is in lower case, as "Ný færsla" lets a user be written.
@@ -270,7 +270,7 @@ Public Class StyringTests
     End Sub
 #End Region
 
-#Region "5. Delete"
+#Region "Delete"
     <Fact>
     Public Sub DeleteRemovesTheUsersRecordOfThatTypeAndListsFromTheStart()
         PutPermissions("ANNA|Anna|SEC|J", "BOB|Bob|ADM|J", "BOB|Bob|SEC|N", "ZED|Zed|SEC|J")
@@ -297,7 +297,7 @@ Public Class StyringTests
     End Sub
 #End Region
 
-#Region "6. Toggle permission"
+#Region "Toggle permission"
     <Fact>
     Public Sub ADoubleClickFlipsThePermission()
         ' ZED's type is in lower case, as "Ný færsla" lets it be written.
@@ -324,7 +324,7 @@ Public Class StyringTests
     End Sub
 #End Region
 
-#Region "7. Pick a row"
+#Region "Pick a row"
     <Fact>
     Public Sub ClickingARowCopiesItIntoThePanelAndAClickOnTheGridHidesIt()
         PutPermissions("ANNA|Anna|SEC|J", "BOB|Bob|ADM|N")
@@ -343,7 +343,7 @@ Public Class StyringTests
     End Sub
 #End Region
 
-#Region "8. Exit"
+#Region "Exit"
     <Fact>
     Public Sub ExitClosesTheWindow()
         PutPermissions("ANNA|Anna|SEC|J", "BOB|Bob|ADM|N")
